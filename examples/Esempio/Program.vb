@@ -3,7 +3,7 @@
 ''' </summary>
 Module Program
 
-    Sub Main()
+    Sub Main(ByVal args As String())
         ' Il database è data/dbScontrino.mdb nella cartella di lavoro.
         Dim db As New MyDatabase()
         Dim settings As Impostazioni = db.getSettings()
@@ -17,6 +17,19 @@ Module Program
         For Each receipt As ScontrinoEmesso In db.getEmittedReceipts()
             Console.WriteLine("{0} {1} {2} {3}", receipt.Id, receipt.CodiceABarre, receipt.PrezzoMezzoLitro, receipt.Descrizione)
         Next
+
+        ' Con il nome di una porta seriale: invia alcuni byte e mostra quelli ricevuti.
+        If args.Length > 0 Then
+            Dim port As New MySerialPort(args(0))
+            Dim errore As String = port.OpenPort()
+            If errore = String.Empty Then
+                errore = port.TxBytes(Text.Encoding.ASCII.GetBytes("SCONTRINO" & vbLf))
+                Threading.Thread.Sleep(2000)
+                Console.WriteLine("Ricevuti: {0}", String.Join(" ", port.ReadAllRxBytes()))
+                port.ClosePort()
+            End If
+            Console.WriteLine("Porta {0}: {1}", args(0), If(errore = String.Empty, "ok", errore))
+        End If
 
         Application.Run(New About())
     End Sub
