@@ -217,8 +217,8 @@ Public Class MySerialPort
     Public Function OpenPort() As String
         Dim strError As String = String.Empty
 
-        ' On success the queue is replaced, dropping unread bytes. If Open throws, the old queue
-        ' stays and the message is returned.
+        ' On success the queue is emptied, dropping unread bytes. If Open throws, the queue stays
+        ' and the message is returned.
         Try
             ' SerialPort refuses a PortName change while open, so the port is closed before
             ' settings are applied.
@@ -233,11 +233,15 @@ Public Class MySerialPort
             ' fire for every single byte.
             comPort.ReceivedBytesThreshold = _bytesThreshold
 
-            ' apro la porta...
-            comPort.Open()
+            ' The queue stays locked while the port opens, so bytes received meanwhile are queued
+            ' only after it is emptied.
+            SyncLock _bufferReceivedBytes
+                ' apro la porta...
+                comPort.Open()
 
-            ' cancello il buffer
-            _bufferReceivedBytes = New Queue(Of Byte)
+                ' cancello il buffer
+                _bufferReceivedBytes.Clear()
+            End SyncLock
         Catch ex As Exception
             strError = ex.Message
         End Try
@@ -275,14 +279,19 @@ Public Class MySerialPort
     Private Sub MySerialPort_DataReceived(ByVal sender As Object, ByVal e As SerialDataReceivedEventArgs)
         ' SerialPort raises this on a secondary thread. With 5 bytes waiting, dataBuffer is
         ' declared (4), which gives indices 0 to 4. With 0 bytes it is (-1), an empty array.
-        Dim numOfByteRead As Integer = comPort.BytesToRead
-        Dim dataBuffer(numOfByteRead - 1) As Byte
+        Try
+            Dim numOfByteRead As Integer = comPort.BytesToRead
+            Dim dataBuffer(numOfByteRead - 1) As Byte
 
-        'reads the bytes into the dataBuffer** 
-        comPort.Read(dataBuffer, 0, numOfByteRead)
+            'reads the bytes into the dataBuffer, keeping only those actually read
+            numOfByteRead = comPort.Read(dataBuffer, 0, numOfByteRead)
+            ReDim Preserve dataBuffer(numOfByteRead - 1)
 
-        ' accodo al buffer
-        Me._addByteToBuffer(dataBuffer)
+            ' accodo al buffer
+            Me._addByteToBuffer(dataBuffer)
+        Catch ex As Exception
+            ' la porta è stata chiusa mentre l'evento era in attesa: non c'è nulla da leggere
+        End Try
     End Sub
 
 End Class
