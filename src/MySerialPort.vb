@@ -14,11 +14,11 @@ Public Class MySerialPort
     Public Const DEF_BYTES_THRESHOLD As Integer = 1
 
     Private _portName As String = DEF_PORT_NAME
-    Private _baudRate As Integer = CInt(BaudRateValue.BR_9600)
-    Private _parity As Parity = System.IO.Ports.Parity.None
-    Private _stopBits As StopBits = System.IO.Ports.StopBits.One
-    Private _dataBits As Integer = 8
-    Private _bytesThreshold As Integer = 1
+    Private _baudRate As Integer = DEF_BAUD_DATE
+    Private _parity As Parity = DEF_PARITY
+    Private _stopBits As StopBits = DEF_STOP_BITS
+    Private _dataBits As Integer = DEF_DATA_BITS
+    Private _bytesThreshold As Integer = DEF_BYTES_THRESHOLD
     Private comPort As New SerialPort
     ' buffer temporaneo in ingresso
     Private _bufferReceivedBytes As Queue(Of Byte) = Nothing
@@ -27,9 +27,9 @@ Public Class MySerialPort
     ''' The handler is attached once, here. Reopening the port therefore never adds a second
     ''' subscription.
     ''' </summary>
-    Public Sub New(Optional ByVal PortName As String = DEF_PORT_NAME, Optional ByVal BaudRate As Integer = 9600,
-                   Optional ByVal Parity As Parity = System.IO.Ports.Parity.None, Optional ByVal StopBits As StopBits = System.IO.Ports.StopBits.One,
-                   Optional ByVal DataBits As Integer = 8, Optional ByVal BytesThreshold As Integer = 1)
+    Public Sub New(Optional ByVal PortName As String = DEF_PORT_NAME, Optional ByVal BaudRate As Integer = DEF_BAUD_DATE,
+                   Optional ByVal Parity As Parity = DEF_PARITY, Optional ByVal StopBits As StopBits = DEF_STOP_BITS,
+                   Optional ByVal DataBits As Integer = DEF_DATA_BITS, Optional ByVal BytesThreshold As Integer = DEF_BYTES_THRESHOLD)
 
         _portName = PortName
         _baudRate = BaudRate
@@ -72,7 +72,7 @@ Public Class MySerialPort
             Return CType(_baudRate, BaudRateValue)
         End Get
         Set(ByVal value As BaudRateValue)
-            _baudRate = CInt(value)
+            _baudRate = value
         End Set
     End Property
     Public Property Parity() As Parity
