@@ -456,7 +456,7 @@ Public Class Impostazioni
                    Optional ByVal MostraCredito As Boolean = RECEIPT_SHOW_CREDIT_DEF_VALUE, _
                    Optional ByVal MostraPrezzoTotale As Boolean = RECEIPT_SHOW_TOTAL_PRICE_DEF_VALUE, _
                    Optional ByVal CodScontrinoSucc As UShort = COD_SCONTRINO_SUCC_DEF_VALUE, _
-                   Optional ByVal IncCodScontrinoc As UShort = INC_COD_SCONTRINO_DEF_VALUE, _
+                   Optional ByVal IncCodScontrino As UShort = INC_COD_SCONTRINO_DEF_VALUE, _
                    Optional ByVal NumeroStampanteNelGruppo As UShort = NUM_STAMPANTE_NEL_GRUPPO, _
                    Optional ByVal DescrSimpleReceipt As String = DESCR_SIMPLE_RECEIPT, _
                    Optional ByVal DescrSimpleReceiptWithCod As String = DESCR_SIMPLE_RECEIPT_WITH_COD, _
@@ -482,7 +482,7 @@ Public Class Impostazioni
         ' Apart from the increment and decrement methods, this is the only place the counter is
         ' set.
         Me._codScontrinoSucc = CodScontrinoSucc
-        Me._incCodScontrino = IncCodScontrinoc
+        Me._incCodScontrino = IncCodScontrino
         Me._numStampanteNelGruppo = NumeroStampanteNelGruppo
         Me._descrSimpleReceipt = DescrSimpleReceipt
         Me._descrSimpleReceiptWithCod = DescrSimpleReceiptWithCod
