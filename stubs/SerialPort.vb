@@ -53,7 +53,7 @@ Namespace Global.System.IO.Ports
             Dim fd As Integer = Syscall.open(Me.PortName, OpenFlags.O_RDWR Or OpenFlags.O_NOCTTY)
             UnixMarshal.ThrowExceptionForLastErrorIf(fd)
             Me._line = New UnixStream(fd)
-            Me._reader = New Thread(AddressOf Me.ReadLine) With {.IsBackground = True}
+            Me._reader = New Thread(AddressOf Me.ReceiveFromLine) With {.IsBackground = True}
             Me._reader.Start(Me._line)
         End Sub
 
@@ -102,7 +102,7 @@ Namespace Global.System.IO.Ports
         End Function
 
         ' Legge dalla linea finché la porta resta aperta su di essa.
-        Private Sub ReadLine(ByVal line As Object)
+        Private Sub ReceiveFromLine(ByVal line As Object)
             Dim stream As UnixStream = CType(line, UnixStream)
             Dim fds() As Pollfd = {New Pollfd With {.fd = stream.Handle, .events = PollEvents.POLLIN}}
             Dim chunk(255) As Byte
